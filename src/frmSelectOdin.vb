@@ -1,0 +1,36 @@
+Public Class frmSelectOdin
+
+    Dim s As String
+    Private Sub cmdok_Click(sender As Object, e As EventArgs) Handles cmdok.Click
+        If rbdiet.Checked = True Then
+            W_PARA = 33259
+            s = "Diet"
+        Else
+            W_PARA = 33442
+            s = "Client"
+        End If
+        Title = txttitle.Text
+        ' Load reads these keys back and only recognises "Diet" and "Client", so the stored
+        ' strings must match.
+        Application.CommonAppDataRegistry.SetValue("Odin", s)
+        Application.CommonAppDataRegistry.SetValue("Title", txttitle.Text)
+        Me.Close()
+    End Sub
+
+    Private Sub frmSelectOdin_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Try
+            s = Application.CommonAppDataRegistry.GetValue("Odin")
+            txttitle.Text = Application.CommonAppDataRegistry.GetValue("Title")
+            If s = "Diet" Then
+                rbdiet.Checked = True
+            ElseIf s = "Client" Then
+                rbclient.Checked = True
+            Else
+                ' A missing or unrecognised stored value falls back to Diet.
+                rbdiet.Checked = True
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+End Class
