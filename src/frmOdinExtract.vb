@@ -232,6 +232,21 @@ Public Class frmOdinExtract
     End Sub
 
 
+    Private Sub cmdstartodin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        gFlag1 = False
+        gDelay = CInt(txtdelay.Text) * 1000
+        Timer4.Enabled = True
+        txtdelay.Enabled = False
+        cmdstartodin.Enabled = False
+        cmdstopodin.Enabled = True
+        C_Extract = New ScriptUpdate
+        Dim extractThread As New Threading.Thread(AddressOf C_Extract.extract_rate)
+        extractThread.IsBackground = True
+        extractThread.Start()
+
+    End Sub
+
     Private Sub cmdstopodin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdstopodin.Click
 
         gFlag1 = True
