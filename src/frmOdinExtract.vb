@@ -304,6 +304,11 @@ Public Class frmOdinExtract
         End If
     End Sub
 
+    Private Sub rdodde_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdodde.CheckedChanged
+        ' "DDE" only answers Excel's requests; "DDE Push" also pokes the grid into Excel.
+        dde = rdodde.Checked
+    End Sub
+
     Private Sub Timer4_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer4.Tick
 
         ReadData()
