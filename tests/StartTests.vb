@@ -9,6 +9,7 @@ Public Class StartTests
 
     <Fact>
     Sub StartShowsNotRegisteredDialogAndClosingItEnds()
+        ObjMain = Nothing
         Dim splash As New frmSplash
         splash.Show()
         Assert.True(WaitFor(Function() Dia IsNot Nothing AndAlso Dia.Visible, 6))
