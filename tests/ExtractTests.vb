@@ -1,4 +1,3 @@
-Imports System.Data.SQLite
 Imports System.Reflection
 
 Public Class ExtractTests
@@ -15,9 +14,6 @@ Public Class ExtractTests
         gFlag1 = True
         Environment.SetEnvironmentVariable("ODIN_TERMINAL_FILE", Nothing)
         IO.File.Delete(terminalFile)
-        For Each form In Application.OpenForms.Cast(Of Form)().ToArray()
-            form.Dispose()
-        Next
     End Sub
 
     ''' <summary>A terminal with another window before it and two watches, A and B.</summary>
@@ -29,13 +25,6 @@ Public Class ExtractTests
 
     Private Shared Function Row(symbol As String, serexp As String, ltp As String) As String
         Return String.Join(vbTab, {symbol, serexp, ltp, "0.4", "1", "2", "3", "4", "5", "6", "7", "8", "9", "10", "11", "10:15:02"})
-    End Function
-
-    Private Shared Function Query(sql As String, Optional item As String = "") As Object
-        Using command As New SQLiteCommand(sql, scon)
-            command.Parameters.AddWithValue("@item", item)
-            Return command.ExecuteScalar()
-        End Using
     End Function
 
     Private Function OpenMainWithWatches() As frmOdinExtract

@@ -1,14 +1,7 @@
 Public Class StartTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each form In Application.OpenForms.Cast(Of Form)().ToArray()
-            form.Dispose()
-        Next
-    End Sub
-
     <Fact>
     Sub StartShowsNotRegisteredDialogAndClosingItEnds()
+        CloseForms()
         ObjMain = Nothing
         Dim splash As New frmSplash
         splash.Show()

@@ -1,9 +1,15 @@
+Imports System.Data.SQLite
 Imports System.Reflection
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>Drives the program's forms in the test's own thread.</summary>
 Module Ui
+    Sub New()
+        ' An error in a form's handler fails the test instead of opening Mono's error dialog.
+        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
+    End Sub
+
     ''' <summary>Pumps the message loop until the condition holds or the seconds pass.</summary>
     Function WaitFor(condition As Func(Of Boolean), Optional seconds As Double = 5) As Boolean
         Dim deadline = DateTime.Now.AddSeconds(seconds)
@@ -45,10 +51,26 @@ Module Ui
 
     ''' <summary>Opens the main window as the splash does for a registered copy.</summary>
     Function OpenMain() As frmOdinExtract
+        CloseForms()
         ObjMain = New frmOdinExtract
         ObjMain.Show()
         Return ObjMain
     End Function
+
+    ''' <summary>Runs SQL on the program's database, with @item as its one parameter.</summary>
+    Function Query(sql As String, Optional item As String = "") As Object
+        Using command As New SQLiteCommand(sql, scon)
+            command.Parameters.AddWithValue("@item", item)
+            Return command.ExecuteScalar()
+        End Using
+    End Function
+
+    ''' <summary>Closes what an earlier test left open, without the quit prompt.</summary>
+    Sub CloseForms()
+        For Each form In Application.OpenForms.Cast(Of Form)().ToArray()
+            form.Dispose()
+        Next
+    End Sub
 
     Function Find(Of T As Control)(form As Form, name As String) As T
         Return form.Controls.Find(name, True).Cast(Of T)().Single()
