@@ -1,15 +1,11 @@
-''' <summary>Opened from the main window's Unregister menu; says what the licence control reports.</summary>
+''' <summary>
+''' Opened from the main window's Unregister menu after its question; like Dialog1, it says what the
+''' licence control reports and brings the main window back when it closes.
+''' </summary>
 Public Class Dialog2
-    Private Sub Dialog2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Label1.Text = If(AxActiveLock1.RegisteredUser, "This copy is registered.", "This copy is not registered.")
-    End Sub
+    Inherits Dialog1
 
-    Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
-        Me.Close()
-    End Sub
-
-    Private Sub Dialog2_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        ' The menu hid the main window.
-        ObjMain.Show()
+    Public Sub New()
+        Text = "Unregister - Odin To Excel"
     End Sub
 End Class
