@@ -5,7 +5,11 @@ Public Class Dialog
     End Sub
 
     Private Sub Dialog_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        ' The hidden splash is the main form, so nothing else would end the program.
+        AfterClose()
+    End Sub
+
+    ''' <summary>The hidden splash is the main form, so nothing else would end the program.</summary>
+    Protected Overridable Sub AfterClose()
         Application.Exit()
     End Sub
 End Class
