@@ -9,12 +9,12 @@ Public Class ScriptUpdate
 
                 lines = UBound(arraylines)
 
-                ' Index 0 is never processed. Any line with fewer than 16 tab fields throws, and
-                ' the Catch then skips the rest of this pass.
+                ' Index 0 is never processed. A line with fewer than 16 tab fields is skipped.
                 For i = 1 To lines
                     Dim arrayrecord(15) As String
 
                     arrayrecord = arraylines(i).Split(vbTab)
+                    If UBound(arrayrecord) < 15 Then Continue For
 
 
                     Dim ss As String
@@ -32,16 +32,17 @@ Public Class ScriptUpdate
 
                     If (sdr1.Read()) Then
 
-                        ' Val returns 0 for a non-numeric field, so a blank field stores zero.
-                        scom2 = New SQLiteCommand("update itemdata set symbol=@symbol,serexp=@serexp,ltp=" & Val(arrayrecord(2)) & ",change=" & Val(arrayrecord(3)) & ",[open]=" & Val(arrayrecord(4)) & ",high=" & Val(arrayrecord(5)) & ",low=" & Val(arrayrecord(6)) & ",Close=" & Val(arrayrecord(7)) & ",volume=" & Val(arrayrecord(8)) & ",buyqty=" & Val(arrayrecord(9)) & ",buyprice=" & Val(arrayrecord(10)) _
-                            & ",sellqty=" & Val(arrayrecord(11)) & ",sellprice=" & Val(arrayrecord(12)) & ",totalbuyqty=" & Val(arrayrecord(13)) & ",totalsellqty=" & Val(arrayrecord(14)) & ",lttime=@lttime  where item=@item ", scon)
+                        ' Val returns 0 for a non-numeric field, so a blank field stores zero. Val
+                        ' and Str always use a point, whatever the system's decimal separator.
+                        scom2 = New SQLiteCommand("update itemdata set symbol=@symbol,serexp=@serexp,ltp=" & Str(Val(arrayrecord(2))) & ",change=" & Str(Val(arrayrecord(3))) & ",[open]=" & Str(Val(arrayrecord(4))) & ",high=" & Str(Val(arrayrecord(5))) & ",low=" & Str(Val(arrayrecord(6))) & ",Close=" & Str(Val(arrayrecord(7))) & ",volume=" & Str(Val(arrayrecord(8))) & ",buyqty=" & Str(Val(arrayrecord(9))) & ",buyprice=" & Str(Val(arrayrecord(10))) _
+                            & ",sellqty=" & Str(Val(arrayrecord(11))) & ",sellprice=" & Str(Val(arrayrecord(12))) & ",totalbuyqty=" & Str(Val(arrayrecord(13))) & ",totalsellqty=" & Str(Val(arrayrecord(14))) & ",lttime=@lttime  where item=@item ", scon)
 
                     Else
 
                         ' Values are positional, so they must match itemdata's column order: item,
                         ' symbol, serexp, fields 2 to 14, then lttime.
-                        scom2 = New SQLiteCommand("insert into itemdata values (@item,@symbol,@serexp," & Val(arrayrecord(2)) & "," & Val(arrayrecord(3)) & "," & Val(arrayrecord(4)) & "," & Val(arrayrecord(5)) & "," & Val(arrayrecord(6)) & "," & Val(arrayrecord(7)) & "," & Val(arrayrecord(8)) & "," & Val(arrayrecord(9)) & "," & Val(arrayrecord(10)) _
-                        & "," & Val(arrayrecord(11)) & "," & Val(arrayrecord(12)) & "," & Val(arrayrecord(13)) & "," & Val(arrayrecord(14)) & ",@lttime )", scon)
+                        scom2 = New SQLiteCommand("insert into itemdata values (@item,@symbol,@serexp," & Str(Val(arrayrecord(2))) & "," & Str(Val(arrayrecord(3))) & "," & Str(Val(arrayrecord(4))) & "," & Str(Val(arrayrecord(5))) & "," & Str(Val(arrayrecord(6))) & "," & Str(Val(arrayrecord(7))) & "," & Str(Val(arrayrecord(8))) & "," & Str(Val(arrayrecord(9))) & "," & Str(Val(arrayrecord(10))) _
+                        & "," & Str(Val(arrayrecord(11))) & "," & Str(Val(arrayrecord(12))) & "," & Str(Val(arrayrecord(13))) & "," & Str(Val(arrayrecord(14))) & ",@lttime )", scon)
 
                     End If
                     scom2.Parameters.AddWithValue("@item", ss)
@@ -54,14 +55,16 @@ Public Class ScriptUpdate
 
                 Next i
                 Threading.Thread.Sleep(gDelay)
-                ' The stop flag is checked only after the pause, never mid-pass.
-                If (gFlag1 = True) Then
+                ' Checked only after the pause, never mid-pass: Stop, or a Start since then that
+                ' began another thread, ends this one.
+                If (gFlag1 = True) Or C_Extract IsNot Me Then
                     Exit Sub
                 End If
 
             Catch ex As Exception
+                If sdr1 IsNot Nothing Then sdr1.Close()
                 Threading.Thread.Sleep(gDelay)
-                If (gFlag1 = True) Then
+                If (gFlag1 = True) Or C_Extract IsNot Me Then
                     Exit Sub
                 End If
             End Try

@@ -42,6 +42,8 @@ Public Class frmOdinExtract
     Private Sub frmOdinExtract_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If flag = True Then
             CloseApplication()    'START Application CLOSING FUNCTION
+            ' A No answer sets flag again, and the window stays open.
+            e.Cancel = flag
         End If
     End Sub
 
@@ -167,9 +169,9 @@ Public Class frmOdinExtract
         Return result
     End Function
     ''' <summary>
-    ''' Visits the first MDI child (5), then its siblings (2). whWnd has slots 0 to 10. ReadData
-    ''' uses checked-list positions as indexes into this array, so the two line up only while every
-    ''' child has a non-empty title.
+    ''' Visits the first MDI child (5), then its siblings (2). whWnd starts with slots 0 to 10 and
+    ''' grows for more children. ReadData uses checked-list positions as indexes into this array,
+    ''' so the two line up only while every child has a non-empty title.
     ''' </summary>
     Function GetWindows(ByVal ParentWindowHandle As IntPtr) As IntPtr()
         Dim whWnd(10) As IntPtr
@@ -178,6 +180,7 @@ Public Class frmOdinExtract
 
         alhwnd12 = GetWindow(ParentWindowHandle, 5)
         Do While Not alhwnd12.Equals(IntPtr.Zero)
+            If i > UBound(whWnd) Then ReDim Preserve whWnd(i)
             ' A fresh slot is Zero, so the search returns the first list view in the child.
             whWnd(i) = FindWindowEx(alhwnd12, whWnd(i), "SysListView32", "")
 
@@ -235,7 +238,7 @@ Public Class frmOdinExtract
     Private Sub cmdstartodin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         gFlag1 = False
-        gDelay = CInt(txtdelay.Text) * 1000
+        gDelay = Val(txtdelay.Text) * 1000
         Timer4.Enabled = True
         txtdelay.Enabled = False
         cmdstartodin.Enabled = False
@@ -276,9 +279,14 @@ Public Class frmOdinExtract
             If dde = False Then
                 If first = True Then
                     first = False
-                    ddeClient1 = New DdeClient("Excel", "Sheet1", dgvodin)
-                    ddeClient1.Connect()
-                    ddeClient1.StartAdvise("R2C1", 1, True, 150000)
+                    Try
+                        ddeClient1 = New DdeClient("Excel", "Sheet1", dgvodin)
+                        ddeClient1.Connect()
+                        ddeClient1.StartAdvise("R2C1", 1, True, 150000)
+                    Catch ex As Exception
+                        ' Excel is not open: the next pass tries again.
+                        first = True
+                    End Try
                 Else
                     ' Grid row x goes to Excel row x+2 and column y to column y+1. For example,
                     ' grid row 0, column 3 becomes "R2C4". Columns 0 to 16 are sent.
@@ -352,6 +360,7 @@ Public Class frmOdinExtract
                 flag = False
                 aaa = CStr(MessageBox.Show("Are You Sure Want To Quit From This Application ?", "Odin To Excel", MessageBoxButtons.YesNo, MessageBoxIcon.Question))
                 If aaa = vbNo Then
+                    flag = True
                     Exit Sub
                 End If
 
@@ -393,6 +402,8 @@ Public Class frmOdinExtract
     End Sub
 
     Private Sub mnucopydde_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnucopydde.Click
+        ' -1 means the pointer was over a header, where there is no cell.
+        If row < 0 Or col < 0 Then Exit Sub
         script = dgvodin.Rows(row).Cells(0).Value
         ' The single quotes keep names with spaces or symbols as one DDE item.
         rowhead = "'" & script & "'"
@@ -401,6 +412,7 @@ Public Class frmOdinExtract
     End Sub
 
     Private Sub mnucopydde1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnucopydde1.Click
+        If row < 0 Then Exit Sub
         script = dgvodin.Rows(row).Cells(0).Value
         rowhead = "'" & script & "'"
         ' Tab-separated, so one paste fills 16 adjacent cells: the name, then 15 links in

@@ -30,7 +30,7 @@ Public Class frmSelectOdin
                 rbdiet.Checked = True
             End If
         Catch ex As Exception
-
+            rbdiet.Checked = True
         End Try
     End Sub
 End Class

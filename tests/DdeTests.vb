@@ -68,6 +68,10 @@ Public Class DdeTests
 
     <Fact>
     Sub DdePushPokesGridIntoSheet1OnlyWhenChosen()
+        main.rdoddepush.Checked = True
+        Assert.False(WaitFor(Function() excel.Pokes.Count > 0, 1))
+
+        main.rdodde.Checked = True
         excel.Register()
         Assert.False(WaitFor(Function() excel.Pokes.Count > 0, 1))
 
@@ -84,7 +88,9 @@ Public Class DdeTests
         main.mnucopydde.PerformClick()
         Assert.Equal("=OdinExcel|item!'GOLD'", Clipboard.GetText())
 
-        GetType(DataGridView).GetMethod("OnCellMouseEnter", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main.dgvodin, {New DataGridViewCellEventArgs(3, 1)})
+        ' What the grid's CellMouseEnter hands the window; on Windows a header is row or column -1.
+        Dim enter = Sub(column As Integer, rowIndex As Integer) GetType(frmOdinExtract).GetMethod("dgvodin_CellMouseEnter", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main.dgvodin, New DataGridViewCellEventArgs(column, rowIndex)})
+        enter(3, 1)
         main.mnucopydde.PerformClick()
         Assert.Equal("=OdinExcel|ltp!'NIFTYMAR'", Clipboard.GetText())
 
@@ -99,5 +105,13 @@ Public Class DdeTests
         Assert.Equal(2, lines.Length)
         Assert.StartsWith("GOLD" & vbTab & "=OdinExcel|SerExp!'GOLD'", lines(0))
         Assert.StartsWith("NIFTYMAR" & vbTab, lines(1))
+
+        ' Over a header there is no cell or row to link, so nothing is copied.
+        enter(3, -1)
+        main.mnucopydde.PerformClick()
+        main.mnucopydde1.PerformClick()
+        enter(-1, 1)
+        main.mnucopydde.PerformClick()
+        Assert.StartsWith("GOLD" & vbTab, Clipboard.GetText())
     End Sub
 End Class

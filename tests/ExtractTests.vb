@@ -12,6 +12,7 @@ Public Class ExtractTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         gFlag1 = True
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = Nothing
         Environment.SetEnvironmentVariable("ODIN_TERMINAL_FILE", Nothing)
         IO.File.Delete(terminalFile)
     End Sub
@@ -39,6 +40,10 @@ Public Class ExtractTests
         WriteTerminal("100")
         Dim main = OpenMainWithWatches()
         Assert.Equal({"Watch A", "Watch B"}, main.chkListbox.Items.Cast(Of String)())
+
+        IO.File.WriteAllLines(terminalFile, {"title=FT-Engines"}.Concat(Enumerable.Range(1, 12).Select(Function(n) "watch=W" & n)))
+        main.cmdrefresh.PerformClick()
+        Assert.Equal(12, main.chkListbox.Items.Count)
     End Sub
 
     <Fact>
@@ -52,6 +57,8 @@ Public Class ExtractTests
 
     <Fact>
     Sub StartExtractStoresTickedWatchAndStopEndsIt()
+        ' Prices are stored the same where the decimal separator is a comma.
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("de-DE")
         WriteTerminal("100")
         Dim main = OpenMainWithWatches()
         main.chkListbox.SetItemChecked(0, True)
@@ -70,6 +77,11 @@ Public Class ExtractTests
         Threading.Thread.Sleep(1500)
         Query("delete from itemdata")
         Assert.False(WaitFor(Function() Query("select count(*) from itemdata") > 0, 2.5))
+
+        Find(Of TextBox)(main, "txtdelay").Text = ""
+        main.cmdstartodin.PerformClick()
+        Assert.True(main.cmdstopodin.Enabled)
+        main.cmdstopodin.PerformClick()
     End Sub
 
     <Fact>

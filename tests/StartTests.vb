@@ -60,6 +60,11 @@ Public Class StartTests
     Sub ExitAsksAndSavesDelayAndNoKeepsWindow()
         SaveSettings("Diet", "FT-Engines", "10")
         Dim main = OpenMain()
+        Dim closeBox = AnswerMessageBox("No")
+        main.Close()
+        Assert.Contains("Quit", closeBox())
+        Assert.True(main.Visible)
+
         Find(Of TextBox)(main, "txtdelay").Text = "4"
         Dim question = AnswerMessageBox("No")
         main.mnuexit.PerformClick()
