@@ -51,8 +51,8 @@ Public Class frmOdinExtract
     Private Sub frmOdinExtract_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' The service name must match the copied formulas, for example =OdinExcel|Ltp!'Gold'.
-            Dim dde As DdeServer = New MyServer1("OdinExcel")
-            dde.Register()
+            Dim server As DdeServer = New MyServer1("OdinExcel")
+            server.Register()
             ' Set so that closing with the window's X also goes through the quit prompt.
             flag = True
             first = True
@@ -89,7 +89,7 @@ Public Class frmOdinExtract
             txtdelay.Text = CStr(Application.CommonAppDataRegistry.GetValue("Delay"))
             ' Falls back to 10 when no delay has been saved.
             If txtdelay.Text = "" Then
-                txtdelay.Text = CInt(10)
+                txtdelay.Text = "10"
             End If
         Catch ex As Exception
             MsgBox(ex.Message & ex.StackTrace, , "Error")
@@ -147,15 +147,15 @@ Public Class frmOdinExtract
 
             'no Need to check for titles with length 0
             If ln > 0 Then
-                Dim ti As StringBuilder
+                Dim windowTitle As StringBuilder
                 ' One extra slot for the null, so a 12-character title needs a 13-character
                 ' buffer.
                 ln = ln + 1
-                ti = New StringBuilder(ln)
-                SendMessage(lhWndP, 13, ln, ti)
+                windowTitle = New StringBuilder(ln)
+                SendMessage(lhWndP, 13, ln, windowTitle)
 
                 'compare model's title with passed string
-                If InStr(1, ti.ToString, sCaption) > 0 Then
+                If InStr(1, windowTitle.ToString, sCaption) > 0 Then
                     result = True
                     lWnd = lhWndP
                     Exit Do
@@ -175,25 +175,25 @@ Public Class frmOdinExtract
     ''' </summary>
     Function GetWindows(ByVal ParentWindowHandle As IntPtr) As IntPtr()
         Dim whWnd(10) As IntPtr
-        Dim alhwnd12 As IntPtr
+        Dim childWindow As IntPtr
         i = 0
 
-        alhwnd12 = GetWindow(ParentWindowHandle, 5)
-        Do While Not alhwnd12.Equals(IntPtr.Zero)
+        childWindow = GetWindow(ParentWindowHandle, 5)
+        Do While Not childWindow.Equals(IntPtr.Zero)
             If i > UBound(whWnd) Then ReDim Preserve whWnd(i)
             ' A fresh slot is Zero, so the search returns the first list view in the child.
-            whWnd(i) = FindWindowEx(alhwnd12, whWnd(i), "SysListView32", "")
+            whWnd(i) = FindWindowEx(childWindow, whWnd(i), "SysListView32", "")
 
-            ln = SendMessage(alhwnd12, 14, IntPtr.Zero, IntPtr.Zero)
+            ln = SendMessage(childWindow, 14, IntPtr.Zero, IntPtr.Zero)
             If ln > 0 Then
                 ln = ln + 1
-                Dim tiA As StringBuilder = New StringBuilder(ln)
-                SendMessage(alhwnd12, 13, ln, tiA)
-                chkListbox.Items.Add(tiA.ToString())
+                Dim childTitle As StringBuilder = New StringBuilder(ln)
+                SendMessage(childWindow, 13, ln, childTitle)
+                chkListbox.Items.Add(childTitle.ToString())
 
             End If
 
-            alhwnd12 = GetWindow(alhwnd12, 2)
+            childWindow = GetWindow(childWindow, 2)
             i += 1
         Loop
 
@@ -218,12 +218,12 @@ Public Class frmOdinExtract
 
     Private Sub ReadData()
 
-        Dim keys As Object
+        Dim checkedIndex As Object
         Try
             ' Reset on each read so StrData holds only the current snapshot.
             StrData = ""
-            For Each keys In chkListbox.CheckedIndices
-                WindowText(chldwnds(keys))
+            For Each checkedIndex In chkListbox.CheckedIndices
+                WindowText(chldwnds(checkedIndex))
             Next
         Catch ex As Exception
             MsgBox(ex.Message & ex.StackTrace, , "Error")
@@ -291,7 +291,6 @@ Public Class frmOdinExtract
                     ' Grid row x goes to Excel row x+2 and column y to column y+1. For example,
                     ' grid row 0, column 3 becomes "R2C4". Columns 0 to 16 are sent.
                     For x = 0 To rows - 1
-                        y = 0
                         For y = 0 To 16
                             Try
                                 ddeClient1.Poke("R" & x + 2 & "C" & y + 1, dgvodin.Rows(x).Cells(y).Value, 20000)
@@ -330,9 +329,7 @@ Public Class frmOdinExtract
     End Sub
 
     Private Sub mnuunregister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuunregister.Click
-        Dim aaa As String
-        aaa = CStr(MessageBox.Show("Are You Sure Want To Unregister This Application ?", "Unregister - Odin To Excel", MessageBoxButtons.YesNo, MessageBoxIcon.Question))
-        If aaa = vbNo Then
+        If MessageBox.Show("Are You Sure Want To Unregister This Application ?", "Unregister - Odin To Excel", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
             Exit Sub
         End If
         Dia2 = New Dialog2
@@ -354,12 +351,10 @@ Public Class frmOdinExtract
     Private Sub CloseApplication()
         ' Saved before the prompt, so the delay is kept even if quitting is cancelled.
         Application.CommonAppDataRegistry.SetValue("Delay", txtdelay.Text)
-        Dim aaa As String
         Try
             If flag = True Then
                 flag = False
-                aaa = CStr(MessageBox.Show("Are You Sure Want To Quit From This Application ?", "Odin To Excel", MessageBoxButtons.YesNo, MessageBoxIcon.Question))
-                If aaa = vbNo Then
+                If MessageBox.Show("Are You Sure Want To Quit From This Application ?", "Odin To Excel", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
                     flag = True
                     Exit Sub
                 End If
