@@ -12,16 +12,16 @@ Imports NDde.Server
 Public Class frmOdinExtract
 
     Dim lhWndP As IntPtr
-    Dim hWnd1 As IntPtr
+    Dim hWndMdiClient As IntPtr
     Dim ln As Integer
     Dim chldwnds() As IntPtr
     ''' <summary>
     ''' CloseApplication clears this before calling Me.Close, so the FormClosing raised by that call
     ''' does not show the quit prompt a second time.
     ''' </summary>
-    Dim flag As Boolean     'FOR CREATE OPEN CLOSE PROHIBIT DOUBLE INSTANCE
+    Dim confirmClose As Boolean     'FOR CREATE OPEN CLOSE PROHIBIT DOUBLE INSTANCE
     Dim i As Integer
-    Dim x1, y1 As Integer
+    Dim mouseX, mouseY As Integer
     Dim x, y As Integer
     Dim row, col, rows As Integer
     Dim rowhead, colhead As String
@@ -40,10 +40,10 @@ Public Class frmOdinExtract
     End Sub
 
     Private Sub frmOdinExtract_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If flag = True Then
+        If confirmClose = True Then
             CloseApplication()    'START Application CLOSING FUNCTION
-            ' A No answer sets flag again, and the window stays open.
-            e.Cancel = flag
+            ' A No answer sets confirmClose again, and the window stays open.
+            e.Cancel = confirmClose
         End If
     End Sub
 
@@ -54,7 +54,7 @@ Public Class frmOdinExtract
             Dim server As DdeServer = New MyServer1("OdinExcel")
             server.Register()
             ' Set so that closing with the window's X also goes through the quit prompt.
-            flag = True
+            confirmClose = True
             first = True
             Connect()
             If isRegisteredUser = True Then
@@ -111,13 +111,13 @@ Public Class frmOdinExtract
         If GetHandleFromPartialCaption(lhWndP, Title) = True Then
 
             'find the Child Mdiclient of the window
-            hWnd1 = IntPtr.Zero
+            hWndMdiClient = IntPtr.Zero
             ' Market-watch windows are MDI children, so they are searched under the MDIClient
             ' window.
-            hWnd1 = FindWindowEx(lhWndP, hWnd1, "MDIClient", "")
+            hWndMdiClient = FindWindowEx(lhWndP, hWndMdiClient, "MDIClient", "")
 
             'find all the child windows
-            chldwnds = GetWindows(hWnd1)
+            chldwnds = GetWindows(hWndMdiClient)
 
         Else
             ' Timer2 is not restarted here, so it stays stopped until a refresh finds the
@@ -199,7 +199,7 @@ Public Class frmOdinExtract
 
         Return whWnd
     End Function
-    Public Function WindowText(ByVal hWnd As IntPtr)
+    Public Function CopyWatchRows(ByVal hWnd As IntPtr)
 
         If hWnd.Equals(IntPtr.Zero) Then
             Return ""
@@ -223,7 +223,7 @@ Public Class frmOdinExtract
             ' Reset on each read so StrData holds only the current snapshot.
             StrData = ""
             For Each checkedIndex In chkListbox.CheckedIndices
-                WindowText(chldwnds(checkedIndex))
+                CopyWatchRows(chldwnds(checkedIndex))
             Next
         Catch ex As Exception
             MsgBox(ex.Message & ex.StackTrace, , "Error")
@@ -344,7 +344,7 @@ Public Class frmOdinExtract
 
     Private Sub mnuexit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuexit.Click
         ' Set again so the prompt also shows after an earlier answer of No.
-        flag = True
+        confirmClose = True
         CloseApplication()    'START Application CLOSING FUNCTION
     End Sub
 
@@ -352,10 +352,10 @@ Public Class frmOdinExtract
         ' Saved before the prompt, so the delay is kept even if quitting is cancelled.
         Application.CommonAppDataRegistry.SetValue("Delay", txtdelay.Text)
         Try
-            If flag = True Then
-                flag = False
+            If confirmClose = True Then
+                confirmClose = False
                 If MessageBox.Show("Are You Sure Want To Quit From This Application ?", "Odin To Excel", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
-                    flag = True
+                    confirmClose = True
                     Exit Sub
                 End If
 
@@ -387,13 +387,13 @@ Public Class frmOdinExtract
     Private Sub dgvodin_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvodin.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' Uses the last pointer position recorded by MouseMove.
-            ContextMenuStrip1.Show(dgvodin, New Point(x1, y1))
+            ContextMenuStrip1.Show(dgvodin, New Point(mouseX, mouseY))
         End If
     End Sub
 
     Private Sub dgvodin_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvodin.MouseMove
-        x1 = e.X
-        y1 = e.Y
+        mouseX = e.X
+        mouseY = e.Y
     End Sub
 
     Private Sub mnucopydde_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnucopydde.Click
