@@ -11,22 +11,20 @@ Public Class ScriptUpdate
 
                 ' Index 0 is never processed. A line with fewer than 16 tab fields is skipped.
                 For i = 1 To lines
-                    Dim arrayrecord(15) As String
-
-                    arrayrecord = arraylines(i).Split(vbTab)
+                    Dim arrayrecord() As String = arraylines(i).Split(vbTab)
                     If UBound(arrayrecord) < 15 Then Continue For
 
 
-                    Dim ss As String
-                    ss = arrayrecord(0)
+                    Dim item As String
+                    item = arrayrecord(0)
                     If (arrayrecord(1).Length > 5) Then
 
                         ' The key is field 0 plus three characters of field 1 from offset 2. For
                         ' example, "NIFTY" with "28MAR2024" gives "NIFTYMAR".
-                        ss = ss & arrayrecord(1).Substring(2, 3)
+                        item = item & arrayrecord(1).Substring(2, 3)
                     End If
                     scom1 = New SQLiteCommand("select * from itemdata where item=@item ", scon)
-                    scom1.Parameters.AddWithValue("@item", ss)
+                    scom1.Parameters.AddWithValue("@item", item)
 
                     sdr1 = scom1.ExecuteReader()
 
@@ -45,7 +43,7 @@ Public Class ScriptUpdate
                         & "," & Str(Val(arrayrecord(11))) & "," & Str(Val(arrayrecord(12))) & "," & Str(Val(arrayrecord(13))) & "," & Str(Val(arrayrecord(14))) & ",@lttime )", scon)
 
                     End If
-                    scom2.Parameters.AddWithValue("@item", ss)
+                    scom2.Parameters.AddWithValue("@item", item)
                     scom2.Parameters.AddWithValue("@symbol", arrayrecord(0))
                     scom2.Parameters.AddWithValue("@serexp", arrayrecord(1))
                     scom2.Parameters.AddWithValue("@lttime", arrayrecord(15))
