@@ -7,13 +7,13 @@ Imports System.Timers
 ''' </summary>
 Public Class MyServer1
     Inherits DdeServer
-    Public WithEvents dgvtest1 As DataGridView
+    Public WithEvents dgvodin As DataGridView
     Private WithEvents theTimer As System.Timers.Timer
 
     Public Sub New(ByVal service As String)
         MyBase.New(service)
 
-        dgvtest1 = ObjMain.dgvodin
+        dgvodin = ObjMain.dgvodin
         Me.theTimer = New System.Timers.Timer()
 
         Me.theTimer.Interval = 1000
@@ -91,13 +91,13 @@ Public Class MyServer1
         Console.WriteLine("OnRequest:".PadRight(16) + " Service='" + conversation.Service + "' Topic='" + conversation.Topic + "' Handle=" + conversation.Handle.ToString() + " Item='" + item + "' Format=" + format.ToString())
 
         Try
-            Dim ss As String = ""
+            Dim value As String = ""
 
-            For i As Integer = 0 To dgvtest1.Rows.Count - 1
-                If LCase(dgvtest1.Rows(i).Cells(0).Value) = item.ToLower Then
+            For i As Integer = 0 To dgvodin.Rows.Count - 1
+                If LCase(dgvodin.Rows(i).Cells(0).Value) = item.ToLower Then
                     ' The column is looked up by name; an unknown topic throws, and the catch
                     ' returns NotProcessed.
-                    ss = dgvtest1.Rows(i).Cells(conversation.Topic).Value
+                    value = dgvodin.Rows(i).Cells(conversation.Topic).Value
                     Exit For
                 End If
 
@@ -106,7 +106,7 @@ Public Class MyServer1
             If format = 1 Then
                 ' CF_TEXT needs a trailing NUL, so "101.5" becomes 6 bytes. If no row matches,
                 ' only the NUL is sent.
-                Return New DdeServer.RequestResult(System.Text.Encoding.ASCII.GetBytes(ss & Convert.ToChar(0)))
+                Return New DdeServer.RequestResult(System.Text.Encoding.ASCII.GetBytes(value & Convert.ToChar(0)))
 
             End If
         Catch ex As Exception
@@ -119,18 +119,18 @@ Public Class MyServer1
         Console.WriteLine("OnAdvise:".PadRight(16) + " Service='" + Me.Service + "' Topic='" + topic + "' Item='" + item + "' Format=" + format.ToString())
 
         Try
-            Dim ss As String = ""
+            Dim value As String = ""
 
-            For i As Integer = 0 To dgvtest1.Rows.Count - 1
-                If LCase(dgvtest1.Rows(i).Cells(0).Value) = item.ToLower Then
-                    ss = dgvtest1.Rows(i).Cells(topic).Value
+            For i As Integer = 0 To dgvodin.Rows.Count - 1
+                If LCase(dgvodin.Rows(i).Cells(0).Value) = item.ToLower Then
+                    value = dgvodin.Rows(i).Cells(topic).Value
                     Exit For
                 End If
 
             Next
 
             If (format = 1) Then
-                Return System.Text.Encoding.ASCII.GetBytes(ss & Convert.ToChar(0))
+                Return System.Text.Encoding.ASCII.GetBytes(value & Convert.ToChar(0))
             End If
         Catch ex As Exception
 
