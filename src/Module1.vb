@@ -23,7 +23,7 @@ Module Module1
     Public StrData As String = ""
     Public OdinGlobal As String
     ''' <summary>Set to stop the extraction thread.</summary>
-    Public gFlag1 As Boolean
+    Public gStopExtract As Boolean
     ''' <summary>Pause between extraction passes, in milliseconds.</summary>
     Public gDelay As Integer
     Public C_Extract As ScriptUpdate

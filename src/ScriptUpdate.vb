@@ -55,14 +55,14 @@ Public Class ScriptUpdate
                 Threading.Thread.Sleep(gDelay)
                 ' Checked only after the pause, never mid-pass: Stop, or a Start since then that
                 ' began another thread, ends this one.
-                If (gFlag1 = True) Or C_Extract IsNot Me Then
+                If (gStopExtract = True) Or C_Extract IsNot Me Then
                     Exit Sub
                 End If
 
             Catch ex As Exception
                 If sdr1 IsNot Nothing Then sdr1.Close()
                 Threading.Thread.Sleep(gDelay)
-                If (gFlag1 = True) Or C_Extract IsNot Me Then
+                If (gStopExtract = True) Or C_Extract IsNot Me Then
                     Exit Sub
                 End If
             End Try

@@ -237,7 +237,7 @@ Public Class frmOdinExtract
 
     Private Sub cmdstartodin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        gFlag1 = False
+        gStopExtract = False
         gDelay = Val(txtdelay.Text) * 1000
         Timer4.Enabled = True
         txtdelay.Enabled = False
@@ -252,7 +252,7 @@ Public Class frmOdinExtract
 
     Private Sub cmdstopodin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdstopodin.Click
 
-        gFlag1 = True
+        gStopExtract = True
         Timer4.Enabled = False
         txtdelay.Enabled = True
         cmdstartodin.Enabled = True
@@ -360,7 +360,7 @@ Public Class frmOdinExtract
                 End If
 
                 'CLOSING PROCEDURE
-                gFlag1 = True
+                gStopExtract = True
                 C_Extract = Nothing
                 Me.Close()
                 Application.Exit()

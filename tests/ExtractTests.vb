@@ -11,7 +11,7 @@ Public Class ExtractTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        gFlag1 = True
+        gStopExtract = True
         Globalization.CultureInfo.DefaultThreadCurrentCulture = Nothing
         Environment.SetEnvironmentVariable("ODIN_TERMINAL_FILE", Nothing)
         IO.File.Delete(terminalFile)
